@@ -94,8 +94,8 @@ Public Class frmFileExtendCopy
     '**********************************************************************
     Private Sub frmFileExtendCopy_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         ' Activated fires every time the form regains focus; the flag makes argument handling run
-        ' once. WinForms raises Activated before Shown on first display, so the Shown handler
-        ' setting the same flag does not suppress this block.
+        ' once. Only this handler sets the flag: Mono raises Shown before Activated on first
+        ' display, so a flag set on Shown would skip this block for good.
         If mbolShown = False Then
             mbolShown = True
 
@@ -136,9 +136,6 @@ Public Class frmFileExtendCopy
             End If
 
         End If
-    End Sub
-    Private Sub frmFileExtendCopy_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        If mbolShown = False Then mbolShown = True
     End Sub
     '**********************************************************************
     '*  機能    : 複写開始
