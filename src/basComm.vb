@@ -66,12 +66,17 @@ Module basComm
     End Function
 
     ''' <summary>
-    ''' ファイルパスのフォルダ部分を取得する(.NET)
+    ''' ファイルパスのフォルダ部分を取得する(\\pc\shareの\もそのまま)
     ''' </summary>
     ''' <param name="strPath">ファイルパスstrPath</param>
-    ''' <returns>フォルダ部分</returns>
+    ''' <returns>フォルダ部分(区切りがなければ"")</returns>
     Public Function pGetFilePathName2PathNameNet(strPath As String) As String
-        Return System.IO.Path.GetDirectoryName(strPath)
+        Dim intIndex As Integer = strPath.LastIndexOfAny({"\"c, "/"c})
+
+        If intIndex = -1 Then
+            Return ""
+        End If
+        Return strPath.Substring(0, intIndex)
     End Function
 
     ''' <summary>

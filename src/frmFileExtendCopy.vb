@@ -204,6 +204,8 @@ Public Class frmFileExtendCopy
         ElseIf ChkCopyToFolder(txtCopyTo.Text, strMsg) = eRetCode.failed Then
             If mbolAutoRun = False Then
                 MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Else
+                loAddListBoxLog(strMsg)
             End If
             Exit Sub
         End If
