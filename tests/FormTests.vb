@@ -91,6 +91,25 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Sub Ref_TakesTheChosenFolderOnlyOnOK()
+        Using frm = OpenForm()
+            Dim txtCopyTo = Ctl(Of TextBox)(frm, "txtCopyTo")
+            ' The folder dialog's first node is the desktop folder.
+            Dim Choose = Sub(strButton As String) Answering(AddressOf Ctl(Of Button)(frm, "cmdRef").PerformClick,
+                Sub(frmDialog)
+                    Dim tvFolder = frmDialog.Controls.OfType(Of TreeView).First
+                    tvFolder.SelectedNode = tvFolder.Nodes(0)
+                    frmDialog.Controls.OfType(Of Button).First(Function(cmd) cmd.Text = strButton).PerformClick()
+                End Sub)
+
+            Choose("Cancel")
+            Assert.Equal("", txtCopyTo.Text)
+            Choose("OK")
+            Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), txtCopyTo.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Sub Drop_TakesOneFolderAndRefusesFilesOrSeveral()
         MakeFiles("tdA/x.mp4")
         Using frm = OpenForm()

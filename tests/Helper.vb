@@ -68,15 +68,22 @@ Public MustInherit Class FormTestBase
         ctl.GetType.GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {objArgs})
     End Sub
 
-    ''' <summary>Does an action; message boxes that open meanwhile are closed, their texts returned.</summary>
-    Protected Shared Function Answering(objAction As Action) As List(Of String)
+    ''' <summary>
+    ''' Does an action; message boxes that open meanwhile are closed and their texts returned, or
+    ''' another dialog is answered by objAnswer.
+    ''' </summary>
+    Protected Shared Function Answering(objAction As Action, Optional objAnswer As Action(Of Form) = Nothing) As List(Of String)
         Dim lstMsg As New List(Of String)
         Using objTimer As New Timer With {.Interval = 50}
             AddHandler objTimer.Tick,
                 Sub()
                     For Each frmBox In Application.OpenForms.Cast(Of Form).Where(Function(f) TypeOf f IsNot talleDor.frmFileExtendCopy).ToList
-                        lstMsg.Add(CStr(frmBox.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmBox)))
-                        frmBox.Close()
+                        If objAnswer IsNot Nothing Then
+                            objAnswer(frmBox)
+                        Else
+                            lstMsg.Add(CStr(frmBox.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmBox)))
+                            frmBox.Close()
+                        End If
                     Next
                 End Sub
             objTimer.Start()
