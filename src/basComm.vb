@@ -209,7 +209,7 @@ Module basComm
         intIndex = lstBox.Items.Add(strItem)
         If bolSelect = True Then lstBox.SelectedIndex = intIndex
         If bolShowLast = True Then lstBox.TopIndex = lstBox.Items.Count - 1
-        If bolRefresh = True Then lstBox.Refresh()
+        If bolRefresh = True Then lstBox.Update()
 
         Return eRetCode.ok
     End Function
@@ -269,6 +269,8 @@ Module basComm
         bolTopMost As Boolean, bolCenter As Boolean, bolNormalOnly As Boolean)
         Dim strApp As String = pGetApp2RouteExecuteName()
         Dim strSection As String = frm.Name
+        Dim strLeft As String
+        Dim strWidth As String
 
         If bolGet = eGetSave.eSave Then
             If bolNormalOnly = True And frm.WindowState <> FormWindowState.Normal Then Exit Sub
@@ -286,14 +288,16 @@ Module basComm
         End If
 
         frm.StartPosition = FormStartPosition.Manual
-        If bolLocation = True And GetSetting(strApp, strSection, "Left", "") <> "" Then
-            frm.Left = CInt(GetSetting(strApp, strSection, "Left", "0"))
+        strLeft = GetSetting(strApp, strSection, "Left", "")
+        strWidth = GetSetting(strApp, strSection, "Width", "")
+        If bolLocation = True And strLeft <> "" Then
+            frm.Left = CInt(strLeft)
             frm.Top = CInt(GetSetting(strApp, strSection, "Top", "0"))
         ElseIf bolCenter = True Then
             frm.Location = New Point((Screen.PrimaryScreen.WorkingArea.Width - frm.Width) \ 2, (Screen.PrimaryScreen.WorkingArea.Height - frm.Height) \ 2)
         End If
-        If bolSize = True And GetSetting(strApp, strSection, "Width", "") <> "" Then
-            frm.Width = CInt(GetSetting(strApp, strSection, "Width", "0"))
+        If bolSize = True And strWidth <> "" Then
+            frm.Width = CInt(strWidth)
             frm.Height = CInt(GetSetting(strApp, strSection, "Height", "0"))
         End If
         If bolInScreen = True And Screen.FromRectangle(frm.Bounds).WorkingArea.IntersectsWith(frm.Bounds) = False Then
