@@ -64,11 +64,9 @@ Public Class FormTests
     <Fact>
     Sub Exclusion_AddsOnceAndDeletes()
         MakeFiles("tdA/x.mp4")
-        Using frm = OpenForm()
+        Using frm = RunForm(False)
             Dim lstRoot = Ctl(Of ListBox)(frm, "LstRootFolder")
             Dim lstExclusion = Ctl(Of ListBox)(frm, "LstExclusionFolder")
-            Ctl(Of TextBox)(frm, "txtDrive").Text = "/"
-            Ctl(Of TextBox)(frm, "txtExtend").Text = "mp4"
             Ctl(Of Button)(frm, "cmdSerch").PerformClick()
             lstRoot.SelectedItem = "/:\/tdA"
 
