@@ -133,6 +133,33 @@ Module basComm
     End Function
 
     ''' <summary>
+    ''' 二つのファイルの内容が同じか確認する
+    ''' </summary>
+    ''' <param name="strPath1">ファイルstrPath1</param>
+    ''' <param name="strPath2">ファイルstrPath2</param>
+    ''' <returns>大きさと内容が同じならok(読めなければfailed)</returns>
+    Public Function pChk_FileSame(strPath1 As String, strPath2 As String) As eRetCode
+        Try
+            Using br1 As New System.IO.BinaryReader(System.IO.File.OpenRead(strPath1)),
+                  br2 As New System.IO.BinaryReader(System.IO.File.OpenRead(strPath2))
+                If br1.BaseStream.Length <> br2.BaseStream.Length Then Return eRetCode.failed
+                Dim bytBuf1() As Byte
+                Dim bytBuf2() As Byte
+                Do
+                    bytBuf1 = br1.ReadBytes(65536)
+                    bytBuf2 = br2.ReadBytes(65536)
+                    For intIndex As Integer = 0 To bytBuf1.Length - 1
+                        If bytBuf1(intIndex) <> bytBuf2(intIndex) Then Return eRetCode.failed
+                    Next
+                Loop While bytBuf1.Length > 0
+            End Using
+        Catch ex As Exception
+            Return eRetCode.failed
+        End Try
+        Return eRetCode.ok
+    End Function
+
+    ''' <summary>
     ''' フォルダを作成する(途中のフォルダも作成)
     ''' </summary>
     ''' <param name="strPath">フォルダstrPath</param>
@@ -147,7 +174,7 @@ Module basComm
     End Function
 
     ''' <summary>
-    ''' ファイルを複写する(例外は出さない)
+    ''' ファイルを複写する(例外は出さない、失敗したときは複写先を消す)
     ''' </summary>
     ''' <param name="strFrom">複写元strFrom</param>
     ''' <param name="strTo">複写先strTo</param>
@@ -156,6 +183,8 @@ Module basComm
         Try
             System.IO.File.Copy(strFrom, strTo, True)
         Catch ex As Exception
+            '途中で失敗したときは書きかけの複写先を残さない(呼び出し側は複写先の有無で成否を見る)
+            pFileDelete(strTo, "")
             Return eRetCode.failed
         End Try
         Return eRetCode.ok

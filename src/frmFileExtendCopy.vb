@@ -470,7 +470,8 @@ Public Class frmFileExtendCopy
             '項目がないときは-1
             'フォーカスの四角を描く
 
-            Dim pen As Brush = New SolidBrush(LstLog.ForeColor)
+            Dim brsFore As Brush = New SolidBrush(LstLog.ForeColor)
+            Dim pen As Brush = brsFore
             Dim strItem As String = CStr(LstLog.Items(e.Index))
 
             'デフォルトの背景を描画
@@ -491,6 +492,7 @@ Public Class frmFileExtendCopy
             '文字を描画
             e.Graphics.DrawString(CStr(LstLog.Items(e.Index)), e.Font, _
                 pen, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            brsFore.Dispose()
 
             'フォーカスを示す四角形を描画
             e.DrawFocusRectangle()
@@ -1072,13 +1074,12 @@ Public Class frmFileExtendCopy
                         objProgressBar.Value = intIndex
                         Application.DoEvents()
                         pRetVal = pChk_File(strDirTo)
-                        ' Existence of the name is the only test; size and content are not
-                        ' compared. In move mode the source is then deleted even though nothing
-                        ' was copied in this run.
+                        ' Existence of the name is the only test for skipping the copy. In move
+                        ' mode the source is deleted only when the file there has the same content.
                         If pRetVal = eRetCode.ok Then
                             strMsg = "   既に存在:" & strDirTo
                             loAddListBoxLog(strMsg)
-                            If ChkMove.Checked = True Then
+                            If ChkMove.Checked = True AndAlso pChk_FileSame(strCopyFrom, strDirTo) = eRetCode.ok Then
                                 '2019/05/14
 
                                 pRetVal = pFileDelete(strCopyFrom, "")

@@ -24,13 +24,21 @@ Public Class AutoRunTests
     End Sub
 
     <Fact>
-    Sub Move_DeletesSourcesAndLeavesANote()
-        MakeFiles("tdA/x.mp4", "tdA/y.mp4")
+    Sub Move_DeletesCopiedOrSameSourcesAndLeavesANote()
+        MakeFiles("tdA/x.mp4", "tdA/y.mp4", "tdA/z.mp4", "tdB/big.mp4")
+        File.WriteAllBytes(Drive & "/tdB/big.mp4", New Byte(199999) {})
         Directory.CreateDirectory(Dest & "/tdA")
-        File.WriteAllText(Dest & "/tdA/y.mp4", "already there")
+        File.WriteAllText(Dest & "/tdA/y.mp4", "tdA/y.mp4")
+        File.WriteAllText(Dest & "/tdA/z.mp4", "another z")
+        ' The copy of big.mp4 fails on a destination that is full.
+        Directory.CreateDirectory(Dest & "/tdB")
+        Process.Start("mount", "-t tmpfs -o size=64k tmpfs " & Dest & "/tdB").WaitForExit()
         WriteIni("DRIVE:/", "EXTEND:mp4", "COPYTO:" & DestText, "COPY:True", "LOGPUT:False")
-
-        Assert.Equal(0, RunExe("/s:move"))
+        Try
+            Assert.Equal(0, RunExe("/s:move"))
+        Finally
+            Process.Start("umount", Dest & "/tdB").WaitForExit()
+        End Try
 
         Assert.True(File.Exists(Dest & "/tdA/x.mp4"))
         For Each strFile In {"x.mp4", "y.mp4"}
@@ -38,7 +46,13 @@ Public Class AutoRunTests
             Dim strNote = File.ReadAllLines(Drive & "/tdA/" & strFile & "_(移動).txt", SJis)
             Assert.Equal("Delete From:/:\/tdA/" & strFile, strNote(1))
         Next
-        Assert.Contains(" ファイルの移動", ReadLog())
+        Assert.Equal("tdA/z.mp4", File.ReadAllText(Drive & "/tdA/z.mp4"))
+        Assert.Equal("another z", File.ReadAllText(Dest & "/tdA/z.mp4"))
+        Assert.False(File.Exists(Drive & "/tdA/z.mp4_(移動).txt"))
+        Assert.True(File.Exists(Drive & "/tdB/big.mp4"))
+        Dim strLog = ReadLog()
+        Assert.Contains(" ファイルの移動", strLog)
+        Assert.Contains(" ERROR.失敗:/:\/tdB/big.mp4", strLog)
     End Sub
 
     <Fact>
