@@ -9,10 +9,10 @@ Module basCommNet4
     ''' <param name="mSec">秒数mSec</param>
     Public Sub pSleepDoEvents(mSec As Long)
 
-        Dim strCount As Long
+        Dim lngCount As Long
         ' Sleeps in 10 ms slices, pumping window messages between them. 25 runs 3 passes (30 ms),
         ' and zero or less returns at once.
-        For strCount = 0 To mSec - 1 Step 10
+        For lngCount = 0 To mSec - 1 Step 10
             System.Threading.Thread.Sleep(10)
             System.Windows.Forms.Application.DoEvents()
         Next
