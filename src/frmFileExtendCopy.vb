@@ -406,7 +406,7 @@ Public Class frmFileExtendCopy
             DirectCast(e.Data.GetData(DataFormats.FileDrop),  _
             String())
         '** 初期処理 **
-        Dim tmpScriptFile As String = "ファイルは追加できません."
+        Dim strMsg As String = "ファイルは追加できません."
         Dim intCntOpen As Integer = 0
 
         Application.DoEvents()
@@ -416,8 +416,8 @@ Public Class frmFileExtendCopy
         ' Only a single dropped folder is accepted; several items, or one file, are refused.
         If intCntOpen > 1 Then
             ''移動先複数は不可
-            tmpScriptFile = "複数は追加できません."
-            MessageBox.Show(Me, tmpScriptFile, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            strMsg = "複数は追加できません."
+            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         Else
             ''フォルダか確認
@@ -428,8 +428,8 @@ Public Class frmFileExtendCopy
             End If
             If intCntOpen = 0 Then                                               ''対象外
                 Me.Focus()
-                tmpScriptFile = "ファイルは追加できません."
-                MessageBox.Show(Me, tmpScriptFile, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                strMsg = "ファイルは追加できません."
+                MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             Else
 
