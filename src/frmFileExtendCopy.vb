@@ -460,7 +460,7 @@ Public Class frmFileExtendCopy
     '*  戻り値  :
     '*  備考    :
     '**********************************************************************
-    Private Sub LstLoge_DrawItem(sender As Object, e As DrawItemEventArgs) Handles LstLog.DrawItem
+    Private Sub LstLog_DrawItem(sender As Object, e As DrawItemEventArgs) Handles LstLog.DrawItem
 
         ' The index is -1 when the list has no items.
         If e.Index = -1 Then Exit Sub
@@ -471,7 +471,7 @@ Public Class frmFileExtendCopy
             'フォーカスの四角を描く
 
             Dim brsFore As Brush = New SolidBrush(LstLog.ForeColor)
-            Dim pen As Brush = brsFore
+            Dim brsDraw As Brush = brsFore
             Dim strItem As String = CStr(LstLog.Items(e.Index))
 
             'デフォルトの背景を描画
@@ -483,15 +483,15 @@ Public Class frmFileExtendCopy
             If strItem.IndexOf(mMSG_ERROR) = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
 
             Else
-                pen = Brushes.Black       ''黒
+                brsDraw = Brushes.Black   ''黒
 
                 'LightGrayで塗りつぶす
                 e.Graphics.FillRectangle(Brushes.LightGray, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
             End If
 
             '文字を描画
-            e.Graphics.DrawString(CStr(LstLog.Items(e.Index)), e.Font, _
-                pen, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            e.Graphics.DrawString(strItem, e.Font, _
+                brsDraw, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
             brsFore.Dispose()
 
             'フォーカスを示す四角形を描画
