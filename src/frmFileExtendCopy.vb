@@ -790,7 +790,7 @@ Public Class frmFileExtendCopy
         Dim intIdx As Integer = 0
         Dim strDrives() As String = Nothing
         Dim strMsg As String = ""
-        Dim arrayDrives() As String = Nothing
+        Dim arrayFolders() As String = Nothing
         Dim lDrives() As String = System.IO.Directory.GetLogicalDrives()
         Dim strItem As String = ""
         Dim bolFound As Boolean = False
@@ -831,29 +831,29 @@ Public Class frmFileExtendCopy
                 strItem = strDrives(intIndex) & ":\"
                 ' A listed drive that cannot be read throws here. That ends the whole search with
                 ' failed, and the list keeps only what was added before.
-                arrayDrives = System.IO.Directory.GetDirectories(strItem)
-                For intIdx = 0 To arrayDrives.Length - 1
+                arrayFolders = System.IO.Directory.GetDirectories(strItem)
+                For intIdx = 0 To arrayFolders.Length - 1
 
                     ' Only top-level folders are listed. These substring tests drop names starting
                     ' with "$" and the listed system folders.
-                    If arrayDrives(intIdx).ToLower.IndexOf(":\$") > -1 Then
+                    If arrayFolders(intIdx).ToLower.IndexOf(":\$") > -1 Then
                         ''システムフォルダは除外
                         Continue For
                     End If
-                    If arrayDrives(intIdx).ToLower.IndexOf(":\system volume information") > -1 Then
+                    If arrayFolders(intIdx).ToLower.IndexOf(":\system volume information") > -1 Then
                         ''システムフォルダは除外
                         Continue For
                     End If
-                    If arrayDrives(intIdx).ToLower.IndexOf(":\config.msi") > -1 Then
+                    If arrayFolders(intIdx).ToLower.IndexOf(":\config.msi") > -1 Then
                         ''システムフォルダは除外
                         Continue For
                     End If
-                    If arrayDrives(intIdx).ToLower.IndexOf(":\recovery") > -1 Then
+                    If arrayFolders(intIdx).ToLower.IndexOf(":\recovery") > -1 Then
                         ''システムフォルダは除外
                         Continue For
                     End If
 
-                    LstRootFolder.Items.Add(arrayDrives(intIdx))
+                    LstRootFolder.Items.Add(arrayFolders(intIdx))
                 Next
             Next
 
