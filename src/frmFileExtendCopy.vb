@@ -1186,7 +1186,7 @@ Public Class frmFileExtendCopy
         ' effect.
         If bolLogPut = True Then
             ''ListBoxをlogへ出力
-            PuglstLogToFile()
+            PutLstLogToFile()
         End If
 
         objProgressBar.Visible = False
@@ -1245,7 +1245,7 @@ Public Class frmFileExtendCopy
     '*  戻り値  :
     '*  備考    :
     '**********************************************************************
-    Private Sub PuglstLogToFile()
+    Private Sub PutLstLogToFile()
         Dim strPath As String
         Dim strFile As String
         Dim intIndex As Integer = 0
