@@ -890,16 +890,15 @@ Public Class frmFileExtendCopy
         Dim intIndexException As Integer
         Dim bolException As Boolean = False
         Dim strMsg As String = ""
-        Dim fles As IEnumerable(Of String) = Nothing
+        Dim files As IEnumerable(Of String) = Nothing
         Dim kobetsu As New List(Of String)
         Dim timeStartDo As Date = Now
-        Dim sngCnt1 As Double = 0.0
-        Dim sngCnt2 As Double = 0.0
+        Dim dblCnt1 As Double = 0.0
+        Dim dblCnt2 As Double = 0.0
         Dim intSeikou As Integer = 0
         Dim intShippai As Integer = 0
         Dim bolLogPut As Boolean = ChkLog.Checked
         Dim tmpFolderLog As String = GetFolderLog()
-        Dim tmpLogFile As String = "log" & Now.ToString("yyyyMMddHHmmss") & ".txt"
 
         ' Root folders are searched again at the start, so the run uses the drives as they are
         ' now, not the list last shown.
@@ -916,8 +915,6 @@ Public Class frmFileExtendCopy
                 MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         Else
-
-            tmpLogFile = pAdd_PathFileNet(tmpFolderLog, tmpLogFile)
 
             LstLog.Items.Clear()
             LstLog.Sorted = False
@@ -993,30 +990,30 @@ Public Class frmFileExtendCopy
                         Try
                             ' Counted before and after, so the logged number is this folder's
                             ' share only.
-                            sngCnt1 = kobetsu.Count()
+                            dblCnt1 = kobetsu.Count()
                             For intIndexLocal = 0 To strExtents.Length - 1
-                                fles = Nothing
+                                files = Nothing
                                 ' A three-letter pattern such as "*.mov" also matches longer
                                 ' extensions that start with it. An access error anywhere under
                                 ' the folder ends the scan of that folder, and files already added
                                 ' for earlier extensions stay in the list. An extension given
                                 ' twice adds each file twice, and the second attempt finds it
                                 ' already present.
-                                fles = System.IO.Directory.EnumerateFiles(strRootFolder, "*." & strExtents(intIndexLocal), System.IO.SearchOption.AllDirectories)
-                                If fles.Count = 0 Then
+                                files = System.IO.Directory.EnumerateFiles(strRootFolder, "*." & strExtents(intIndexLocal), System.IO.SearchOption.AllDirectories)
+                                If files.Count = 0 Then
                                 Else
                                     '検索結果を順に取得する
-                                    For Each f In fles
-                                        kobetsu.Add(f.ToString)
+                                    For Each f In files
+                                        kobetsu.Add(f)
                                     Next
                                 End If
 
                                 If mbolStop = True Then Exit For
                             Next
-                            sngCnt2 = kobetsu.Count()
+                            dblCnt2 = kobetsu.Count()
 
                             txtFileNum.Text = kobetsu.Count.ToString("#,##0")
-                            strMsg = "  フォルダ:" & pAddRightSpace(strRootFolder, 30) & " - 件数:" & (sngCnt2 - sngCnt1).ToString("#,##0")
+                            strMsg = "  フォルダ:" & pAddRightSpace(strRootFolder, 30) & " - 件数:" & (dblCnt2 - dblCnt1).ToString("#,##0")
                             loAddListBoxLog(strMsg)
                         Catch ex As Exception
                             strMsg = " ERROR:" & strRootFolder
@@ -1042,7 +1039,7 @@ Public Class frmFileExtendCopy
                 If ChkCopy.Checked = False Then
                     pShowMessageLabel(Me, lblMessage, True, "リスト作成中です...")
                     For intIndex = 0 To kobetsu.Count - 1
-                        strCopyFrom = kobetsu(intIndex).ToString
+                        strCopyFrom = kobetsu(intIndex)
                         txtMessage.Text = strCopyFrom
                         objProgressBar.Value = intIndex
                         Application.DoEvents()
@@ -1066,7 +1063,7 @@ Public Class frmFileExtendCopy
 
                     pShowMessageLabel(Me, lblMessage, True, "複写中です...")
                     For intIndex = 0 To kobetsu.Count - 1
-                        strCopyFrom = kobetsu(intIndex).ToString
+                        strCopyFrom = kobetsu(intIndex)
                         ' Same mapping as the list branch; keep the two in step, since the list
                         ' branch is what a listing-only run reports.
                         strDirTo = pAdd_PathFile(strCopyToRootFolder, strCopyFrom.Substring(3, strCopyFrom.Length - 3).Trim)
